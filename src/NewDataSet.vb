@@ -1,0 +1,8 @@
+Partial Class NewDataSet
+
+
+    Partial Public Class SMSDataTable
+
+    End Class
+
+End Class
