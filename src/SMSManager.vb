@@ -336,7 +336,7 @@ Public Class SMSManager
                 If i.FirstName <> "" Then
                     nodeName = nodeName & ", " & i.FirstName
                 End If
-                If n.Nodes.Find(nodeName, False).Length = 0 Then
+                If n.Nodes.Find(Trim(i.FirstName & " " & i.LastName), False).Length = 0 Then
                     n.Nodes.Add(Trim(i.FirstName & " " & i.LastName), nodeName)
                 End If
             Next
@@ -483,7 +483,7 @@ Public Class SMSManager
         Catch ex As Exception
 
         End Try
-        Application.Exit()
+        Me.Close()
     End Sub
 
     Private Sub SynchroniseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SynchroniseToolStripMenuItem.Click
@@ -504,7 +504,7 @@ Public Class SMSManager
         Send(handler, s(0) & "," & s(1) & "," & s(2) & "," & s(3))
     End Sub
 
-    Private Sub popupmsg(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub popupmsg(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon1.BalloonTipClicked
         Dim incoming As New popup
 
         incoming.Text = sms.CONTACTNAME
@@ -547,7 +547,7 @@ Public Class SMSManager
                 If i.FirstName <> "" Then
                     nodeName = nodeName & ", " & i.FirstName
                 End If
-                If n.Nodes.Find(nodeName, False).Length = 0 Then
+                If n.Nodes.Find(Trim(i.FirstName & " " & i.LastName), False).Length = 0 Then
                     n.Nodes.Add(Trim(i.FirstName & " " & i.LastName), nodeName)
                 End If
             Next
@@ -781,7 +781,7 @@ Public Class SMSManager
                 End If
                 DataGridView1.Name = "Sent"
                 dvx1.RowFilter = "FOLDER = 'Sent'"
-                DataGridView1.Columns("Received").HeaderText = "Sent"
+                DataGridView1.Columns("RECEIVED").HeaderText = "Sent"
                 DataGridView1.DataSource = dvx1
             ElseIf Path = "Outbox" Then
                 If DataGridView1.Name = "Contacts" Then
@@ -789,7 +789,7 @@ Public Class SMSManager
                 End If
                 DataGridView1.Name = "Outbox"
                 dvx1.RowFilter = "FOLDER = 'Outbox'"
-                DataGridView1.Columns("Received").HeaderText = "Send Time"
+                DataGridView1.Columns("RECEIVED").HeaderText = "Send Time"
                 DataGridView1.DataSource = dvx1
             ElseIf Path = "Contacts" Then
                 If Not DataGridView1.Name = "Contacts" Then
@@ -816,21 +816,21 @@ Public Class SMSManager
 
                     If n.Tag <> "" Then
                         findContact(n.Name)
-                        DataGridView1.Columns("Received").HeaderText = "Recvd/Sent"
+                        DataGridView1.Columns("RECEIVED").HeaderText = "Recvd/Sent"
                         dvx1.RowFilter = "CONTACTNAME Like  " & "'*" & LikeText(n.Name) & "*'"
                         DataGridView1.DataSource = dvx1
                         DataGridView1.Name = n.Name
                     End If
                 Else
                     If pp = "inbox" Then
-                        DataGridView1.Columns("Received").HeaderText = "Received"
+                        DataGridView1.Columns("RECEIVED").HeaderText = "Received"
                         dvx1.RowFilter = "FOLDER = " & FilterText(nn)
                         DataGridView1.DataSource = dvx1
                         DataGridView1.Name = nn
                     End If
 
                     If pp = "Contacts" Then
-                        DataGridView1.Columns("Received").HeaderText = "Recvd/Sent"
+                        DataGridView1.Columns("RECEIVED").HeaderText = "Recvd/Sent"
                         dvx1.RowFilter = "CONTACTNAME LIKE " & "'*" & LikeText(n.Text) & "*'"
                         DataGridView1.DataSource = dvx1
                         DataGridView1.Name = nn
@@ -980,6 +980,7 @@ Public Class SMSManager
                     Exit Sub
                 End If
                 DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value = folder
+                CType(DataGridView1.Rows.Item(CInt(row)).DataBoundItem, DataRowView).EndEdit()
             Next
             Select Case UCase(DataGridView1.Name)
                 Case "INBOX"
@@ -1415,7 +1416,7 @@ Public Class SMSManager
     Private Sub DeleteListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteListToolStripMenuItem.Click
         Dim n As TreeNode = TView.SelectedNode
 
-        TView.Nodes.Remove(n)
+        n.Remove()
 
     End Sub
 
@@ -1432,8 +1433,8 @@ Public Class SMSManager
 
         Else
 
-            GroupText.pDate.Text = Today
-            GroupText.pTime.Text = Now
+            GroupText.pDate.Value = Today
+            GroupText.pTime.Value = Now
             For x = 0 To Arr.Length - 1
                 GroupText.txtRecipients.Text = GroupText.txtRecipients.Text & Contacts(x)
                 n = n & Arr(x)
@@ -1451,7 +1452,7 @@ Public Class SMSManager
                 dr = dt.Rows.Add()
                 dr("CONTACTNAME") = GroupText.txtRecipients.Text
                 dr("BODY") = GroupText.txtMessage.Text
-                dr("RECEIVED") = CDate(GroupText.pDate.Text & " " & GroupText.pTime.Text)
+                dr("RECEIVED") = GroupText.pDate.Value.Date + GroupText.pTime.Value.TimeOfDay
                 dr("ADDRESS") = n
                 dr("FOLDER") = "Outbox"
                 dr("ITEMID") = "List::" & Now

@@ -1,0 +1,235 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+
+' Plays the phone's client over loopback: what it reads from the PC carries no terminator,
+' what it sends ends with <EOF>.
+Public Class FakePhone
+
+    Private ReadOnly client As New TcpClient(AddressFamily.InterNetwork)
+    Private pending As String = ""
+
+    Public Sub New()
+        Dim pc As IPAddress = Dns.GetHostEntry(Dns.GetHostName()).AddressList.First(Function(a) a.AddressFamily = AddressFamily.InterNetwork)
+        WaitFor(Function()
+                    Try
+                        client.Connect(pc, 11000)
+                    Catch ex As SocketException
+                    End Try
+                    Return client.Connected
+                End Function)
+        client.ReceiveTimeout = 60000
+    End Sub
+
+    ' All that the PC has sent, up to and including the first "last".
+    Public Function Read(ByVal last As String) As String
+        Dim buffer(4095) As Byte
+        Do While pending.IndexOf(last, StringComparison.Ordinal) < 0
+            Dim count As Integer = client.GetStream().Read(buffer, 0, buffer.Length)
+            If count = 0 Then Throw New IOException("The PC closed the connection")
+            pending &= Encoding.ASCII.GetString(buffer, 0, count)
+        Loop
+        Dim ending As Integer = pending.IndexOf(last, StringComparison.Ordinal) + last.Length
+        Read = pending.Substring(0, ending)
+        pending = pending.Substring(ending)
+    End Function
+
+    Public Sub Send(ByVal message As String)
+        Dim bytes() As Byte = Encoding.ASCII.GetBytes(message & "<EOF>")
+        client.GetStream().Write(bytes, 0, bytes.Length)
+        Thread.Sleep(500)
+    End Sub
+
+End Class
+
+' One form for all that talks to the phone: port 11000 is fixed and the listener stays open.
+Public Class PhoneFixture
+
+    Public ReadOnly Form As Global.SMSManager.SMSManager
+    Public ReadOnly Phone As FakePhone
+    Public ReadOnly FirstSync As String
+
+    Public Sub New()
+        OnUi(Sub() Seed())
+        Dim device As String = Path.Combine(Environment.CurrentDirectory, "device")
+        Dim client As String = Path.Combine(device, "Program Files", "pocketSMS")
+        Directory.CreateDirectory(client)
+        File.Copy("/bin/true", Path.Combine(client, "Pockpcsocket.exe"), True)
+        Form = NewForm(device)
+        Phone = New FakePhone()
+        FirstSync = Phone.Read("</SYNCH>")
+    End Sub
+
+End Class
+
+<CollectionDefinition("phone")>
+Public Class PhoneCollection
+    Implements ICollectionFixture(Of PhoneFixture)
+End Class
+
+<Collection("phone")>
+Public Class PhoneTests
+
+    Private ReadOnly app As PhoneFixture
+    Private ReadOnly form As Global.SMSManager.SMSManager
+    Private ReadOnly phone As FakePhone
+
+    Public Sub New(ByVal app As PhoneFixture)
+        Me.app = app
+        form = app.Form
+        phone = app.Phone
+    End Sub
+
+    <Fact>
+    Public Sub ConnectStartsTheClientAsksForASyncAndStartsTheOutbox()
+        Assert.True(form.started)
+        Assert.Equal("<SYNCH>," & CStr(#12/2/2026 5:40:00 PM#) & "," & CStr(#12/1/2026 9:20:00 AM#) & ",</SYNCH>", app.FirstSync)
+        Assert.True(form.OutQueue.IsAlive)
+    End Sub
+
+    <Fact>
+    Public Sub SyncMergesTheInboxAndSentListsAndSavesThem()
+        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "n1", "0700111", "Pat Lee", "New one", #1/1/2030 8:00:00 AM#)}}))
+        phone.Send(Xml(New SENT With {.SMS = {Sms("Sent", "n2", "0700111", "Pat Lee", "New reply", #1/1/2030 8:05:00 AM#)}}))
+        WaitFor(Function() Row(form, "n2"))
+        Assert.Equal("inbox", Saved("n1")("FOLDER"))
+        Assert.Equal("Sent", Saved("n2")("FOLDER"))
+        OnUi(AddressOf form.SynchroniseToolStripMenuItem.PerformClick)
+        Assert.Equal("<SYNCH>," & CStr(#1/1/2030 8:00:00 AM#) & "," & CStr(#1/1/2030 8:05:00 AM#) & ",</SYNCH>", phone.Read("</SYNCH>"))
+        Browse(form, "inbox")
+        Assert.Equal("n1", GridIds(form)(0))
+    End Sub
+
+    <Fact>
+    Public Sub IncomingMessageShowsABalloonWhosePopupSendsTheReply()
+        phone.Send(Xml(Sms("inbox", "p1", "0700333", "Sam Cole", "Call me", Date.Now)))
+        Assert.StartsWith("<SYNCH>", phone.Read("</SYNCH>"))
+        Assert.Equal("Message From Sam Cole", OnUi(Function() form.NotifyIcon1.BalloonTipTitle))
+        Later(Sub() GetType(NotifyIcon).GetMethod("OnBalloonTipClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.NotifyIcon1, {EventArgs.Empty}))
+        Dim shown As popup = Dialog(Of popup)()
+        Assert.Equal({"Sam Cole", "0700333", "Call me"}, OnUi(Function() {shown.Text, shown.txtFrom.Text, shown.txtSubject.Text}))
+        OnUi(Sub()
+                 shown.btnReply.PerformClick()
+                 shown.TxtReply.Text = "On my way"
+                 shown.btnReply.PerformClick()
+             End Sub)
+        Dim sent As String = phone.Read("</SYNCH>")
+        Assert.Contains("<ADDRESS>0700333</ADDRESS>", sent)
+        Assert.Contains("<BODY>On my way</BODY>", sent)
+    End Sub
+
+    <Fact>
+    Public Sub QuickMessageIsSentOnlyWithANumber()
+        OnUi(Sub()
+                 form.txtSend.Text = ""
+                 form.txtBody.Text = "To nobody"
+                 form.Button2.PerformClick()
+                 form.SynchroniseToolStripMenuItem.PerformClick()
+             End Sub)
+        Assert.StartsWith("<SYNCH>", phone.Read("</SYNCH>"))
+        OnUi(Sub()
+                 form.txtSend.Text = "0700222"
+                 form.txtBody.Text = "Quick hello"
+                 form.Button2.PerformClick()
+             End Sub)
+        Dim sent As String = phone.Read("</SYNCH>")
+        Assert.Contains("<ADDRESS>0700222</ADDRESS>", sent)
+        Assert.Contains("<BODY>Quick hello</BODY>", sent)
+    End Sub
+
+    <Fact>
+    Public Sub ReplyFromTheGridSendsTheTypedText()
+        Browse(form, "inbox")
+        SelectRow(form, "ITEMID", "i1")
+        Later(AddressOf form.ReplyToolStripMenuItem.PerformClick)
+        Dim shown As popup = Dialog(Of popup)()
+        OnUi(Sub()
+                 Assert.True(shown.TxtReply.Visible)
+                 shown.TxtReply.Text = "Sure"
+                 shown.btnReply.PerformClick()
+             End Sub)
+        Dim sent As String = phone.Read("</SYNCH>")
+        Assert.Contains("<ADDRESS>+447700900101</ADDRESS>", sent)
+        Assert.Contains("<BODY>Sure</BODY>", sent)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAsksThePhoneAndRemovesWhatItDeleted()
+        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "d1", "0700444", "Dee Fox", "Delete me", #12/3/2026 10:00:00 AM#)}}))
+        WaitFor(Function() Row(form, "d1"))
+        Browse(form, "inbox")
+        SelectRow(form, "ITEMID", "d1")
+        Later(AddressOf form.DeleteToolStripMenuItem.PerformClick)
+        Answer(OpenForm("Delete Items"), "Yes")
+        Dim asked As String = phone.Read("</DELETE>")
+        Assert.Contains("<ITEMID>d1</ITEMID>", asked)
+        phone.Send(asked)
+        WaitFor(Function() Row(form, "d1") Is Nothing)
+        Assert.Null(Saved("d1"))
+        Assert.DoesNotContain("d1", GridIds(form))
+    End Sub
+
+    <Fact>
+    Public Sub CallSendsTheRowsNumberOrTheContactsNumber()
+        Browse(form, "inbox")
+        SelectRow(form, "ITEMID", "i2")
+        OnUi(AddressOf form.PhoneToolStripMenuItem.PerformClick)
+        Assert.Equal("<PHONE>,+447700900202,</PHONE>", phone.Read("</PHONE>"))
+        OnUi(Sub()
+                 form.findContact("Anna Baker")
+                 form.cb2.PerformClick()
+             End Sub)
+        Assert.Equal("<PHONE>,01632960101,</PHONE>", phone.Read("</PHONE>"))
+    End Sub
+
+    <Fact>
+    Public Sub MakePdaVisibleTellsThePhone()
+        OnUi(AddressOf form.MakePDAVisibleToolStripMenuItem.PerformClick)
+        Assert.Equal("<VISIBLE>,,</VISIBLE>", phone.Read("</VISIBLE>"))
+    End Sub
+
+    <Fact>
+    Public Sub SynchroniseContactsSavesAndShowsThem()
+        OnUi(AddressOf form.SynchroniseContactsToolStripMenuItem.PerformClick)
+        Assert.Equal("<CONTACTS>,,</CONTACTS>", phone.Read("</CONTACTS>"))
+        Dim more As New Contacts With {.person = People.person.Concat({New Contact With {.FirstName = "Sam", .LastName = "Cole", .MobileTelephoneNumber = "0700333"}}).ToArray()}
+        phone.Send(Xml(more))
+        WaitFor(Function() Node(form, "Contacts").Nodes.ContainsKey("Sam Cole"))
+        Assert.Equal(3, Node(form, "Contacts").Nodes.Count)
+        Assert.Contains("Cole", File.ReadAllText("contacts.xml", Encoding.Unicode))
+        Browse(form, "Contacts")
+        Assert.Contains("Cole", OnUi(Function() form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("LastName").Value)).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub NewFolderIsAddedOnThePhoneAndKept()
+        OnUi(Sub() form.TView.SelectedNode = form.TView.Nodes("inbox"))
+        Later(AddressOf form.NewFolderToolStripMenuItem.PerformClick)
+        Answer(OpenForm("inbox Folder Name"), "OK", "Family")
+        Assert.Equal("<NEWFOLDER>,Family,</NEWFOLDER>", phone.Read("</NEWFOLDER>"))
+        phone.Send("<FOLDERS>,Work,Family")
+        WaitFor(Function() Node(form, "inbox").Nodes.ContainsKey("Family"))
+        Assert.Equal("<FOLDERS>,Work,Family", GetSetting("PocketSMS", "Folders", "inbox"))
+    End Sub
+
+    <Fact>
+    Public Sub MoveChangesTheFolderOnBothSidesButNotToSent()
+        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #12/4/2026 10:00:00 AM#)}}))
+        WaitFor(Function() Row(form, "m1"))
+        Browse(form, "inbox")
+        SelectRow(form, "ITEMID", "m1")
+        Drop(form, "inbox\Work")
+        Dim moved As String = phone.Read("</MOVE>")
+        Assert.Contains("<ITEMID>m1</ITEMID>", moved)
+        Assert.Contains("<NEW_FOLDER>Work</NEW_FOLDER>", moved)
+        Assert.Equal("Work", Row(form, "m1")("FOLDER"))
+        Assert.Equal("Work", Saved("m1")("FOLDER"))
+
+        Browse(form, "inbox")
+        SelectRow(form, "ITEMID", "i2")
+        Later(Sub() Drop(form, "Sent"))
+        Answer(OpenForm("Transfer Error"), "OK")
+        Assert.Equal("inbox", Row(form, "i2")("FOLDER"))
+    End Sub
+
+End Class

@@ -1,0 +1,45 @@
+Imports System.Net
+Imports System.Net.Sockets
+
+<Collection("phone")>
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartShowsTheSavedInboxFoldersContactsAndListsWithoutADevice()
+        OnUi(Sub() Seed())
+        Dim form = NewForm(Nothing)
+        Assert.False(form.started)
+        Assert.Equal({"i2", "i1"}, GridIds(form))
+        Assert.True(Node(form, "inbox").Nodes.ContainsKey("Work"))
+        Assert.Equal("Baker, Anna", Node(form, "Contacts\Baker, Anna").Text)
+        Assert.Equal("07700900101", Node(form, "Distribution\Friends\Anna Baker").Tag)
+        OnUi(AddressOf form.Close)
+    End Sub
+
+    <Fact>
+    Public Sub ExitTellsThePhoneSavesTheListsAndClosesAndTheNextStartLoadsThem()
+        OnUi(Sub() Seed())
+        Dim form = NewForm(Nothing)
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim phone As New TcpClient()
+        phone.Connect(IPAddress.Loopback, CType(listener.LocalEndpoint, IPEndPoint).Port)
+        form.handler = listener.AcceptSocket()
+        OnUi(Sub()
+                 Dim list As TreeNode = form.TView.Nodes("Distribution").Nodes.Add("Team", "Team")
+                 list.Nodes.Add("Sam Cole", "Sam Cole").Tag = "0700333"
+                 form.ExitToolStripMenuItem.PerformClick()
+             End Sub)
+        Dim buffer(15) As Byte
+        Assert.Equal("<EXIT>", Text.Encoding.ASCII.GetString(buffer, 0, phone.GetStream().Read(buffer, 0, buffer.Length)))
+        Assert.True(form.IsDisposed)
+        Assert.Contains("Sam Cole#0700333#Distribution\Team#Team", File.ReadAllLines("Distribution.txt"))
+
+        Dim again = NewForm(Nothing)
+        Assert.Equal("0700333", Node(again, "Distribution\Team\Sam Cole").Tag)
+        Assert.Equal("07700900101", Node(again, "Distribution\Friends\Anna Baker").Tag)
+        OnUi(AddressOf again.Close)
+        listener.Stop()
+    End Sub
+
+End Class
