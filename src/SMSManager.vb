@@ -980,8 +980,8 @@ Public Class SMSManager
                     Exit Sub
                 End If
                 DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value = folder
-                CType(DataGridView1.Rows.Item(CInt(row)).DataBoundItem, DataRowView).EndEdit()
             Next
+            BindingContext(DataGridView1.DataSource).EndCurrentEdit()
             Select Case UCase(DataGridView1.Name)
                 Case "INBOX"
                     DataGridView1.DataSource = DataSet1.Tables("SMSTEXT")

@@ -122,10 +122,15 @@ Friend Module Gui
         Return OnUi(Function() form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("ITEMID").Value)).ToArray())
     End Function
 
-    Public Sub SelectRow(ByVal form As Global.SMSManager.SMSManager, ByVal column As String, ByVal value As String)
+    ' Selects the rows whose column holds one of the values; the first becomes the current row.
+    Public Sub SelectRow(ByVal form As Global.SMSManager.SMSManager, ByVal column As String, ByVal ParamArray values() As String)
         OnUi(Sub()
+                 Dim rows = form.DataGridView1.Rows.Cast(Of DataGridViewRow)()
                  form.DataGridView1.ClearSelection()
-                 form.DataGridView1.CurrentCell = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(column).Value) = value).Cells(0)
+                 form.DataGridView1.CurrentCell = rows.First(Function(r) CStr(r.Cells(column).Value) = values(0)).Cells(0)
+                 For Each r As DataGridViewRow In rows.Where(Function(x) values.Contains(CStr(x.Cells(column).Value)))
+                     r.Cells(0).Selected = True
+                 Next
              End Sub)
     End Sub
 

@@ -213,17 +213,22 @@ Public Class PhoneTests
     End Sub
 
     <Fact>
-    Public Sub MoveChangesTheFolderOnBothSidesButNotToSent()
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #12/4/2026 10:00:00 AM#)}}))
-        WaitFor(Function() Row(form, "m1"))
+    Public Sub MoveChangesTheFolderOfEachSelectedRowOnBothSidesButNotToSent()
+        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #11/1/2026 10:00:00 AM#),
+                                               Sms("inbox", "m2", "0700555", "Mo Hill", "And me", #11/2/2026 10:00:00 AM#)}}))
+        WaitFor(Function() Row(form, "m2"))
         Browse(form, "inbox")
-        SelectRow(form, "ITEMID", "m1")
+        SelectRow(form, "ITEMID", "m1", "m2")
         Drop(form, "inbox\Work")
         Dim moved As String = phone.Read("</MOVE>")
         Assert.Contains("<ITEMID>m1</ITEMID>", moved)
+        Assert.Contains("<ITEMID>m2</ITEMID>", moved)
         Assert.Contains("<NEW_FOLDER>Work</NEW_FOLDER>", moved)
-        Assert.Equal("Work", Row(form, "m1")("FOLDER"))
-        Assert.Equal("Work", Saved("m1")("FOLDER"))
+        Assert.Equal("Work", Saved("m2")("FOLDER"))
+        Browse(form, "inbox\Work")
+        Assert.Empty({"m1", "m2"}.Except(GridIds(form)))
+        Browse(form, "inbox")
+        Assert.Empty({"m1", "m2"}.Intersect(GridIds(form)))
 
         Browse(form, "inbox")
         SelectRow(form, "ITEMID", "i2")
