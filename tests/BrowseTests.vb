@@ -20,9 +20,8 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub BrowseShowsEachFoldersAndPersonsMessagesNewestFirst()
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "b1", "+447700900101", "Baker, Anna", "Named", #12/5/2026 10:00:00 AM#),
-                                               Sms("Work", "b2", "+447700900303", "Eve Foster", "Later work", #12/6/2026 10:00:00 AM#)}}))
-        WaitFor(Function() Row(form, "b2"))
+        phone.Inbox(form, Sms("inbox", "b1", "+447700900101", "Baker, Anna", "Named", #12/5/2026 10:00:00 AM#),
+                    Sms("Work", "b2", "+447700900303", "Eve Foster", "Later work", #12/6/2026 10:00:00 AM#))
         OnUi(Sub()
                  Dim list As TreeNode = form.TView.Nodes("Distribution").Nodes.Add("Browse", "Browse")
                  list.Nodes.Add("Carl Diaz", "Carl Diaz").Tag = "+447700900202"
@@ -62,8 +61,7 @@ Public Class BrowseTests
     <Fact>
     Public Sub FolderAndContactNamesMayHoldAQuote()
         phone.Send("<FOLDERS>,Work,Bob's")
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("Bob's", "q1", "0700666", "O'Neil, Pat", "Quoted", #12/7/2026 10:00:00 AM#)}}))
-        WaitFor(Function() Row(form, "q1"))
+        phone.Inbox(form, Sms("Bob's", "q1", "0700666", "O'Neil, Pat", "Quoted", #12/7/2026 10:00:00 AM#))
         Browse(form, "inbox\Bob's")
         Assert.Equal({"q1"}, GridIds(form))
         OnUi(Sub() form.TView.Nodes("Contacts").Nodes.Add("Pat O'Neil", "O'Neil, Pat"))

@@ -34,6 +34,19 @@ Public Class FakePhone
         pending = pending.Substring(ending)
     End Function
 
+    ' The phone's inbox list, once the PC holds its last message.
+    Public Sub Inbox(ByVal form As Global.SMSManager.SMSManager, ByVal ParamArray messages() As SMSTEXT)
+        Send(Xml(New INBOX With {.SMS = messages}))
+        WaitFor(Function() Row(form, messages.Last().ITEMID))
+    End Sub
+
+    ' A message the PC sends, then the sync it asks for.
+    Public Sub AssertSends(ByVal address As String, ByVal body As String)
+        Dim sent As String = Read("</SYNCH>")
+        Assert.Contains("<ADDRESS>" & address & "</ADDRESS>", sent)
+        Assert.Contains("<BODY>" & body & "</BODY>", sent)
+    End Sub
+
     Public Sub Send(ByVal message As String)
         Dim bytes() As Byte = Encoding.ASCII.GetBytes(message & "<EOF>")
         client.GetStream().Write(bytes, 0, bytes.Length)
@@ -113,9 +126,7 @@ Public Class PhoneTests
                  shown.TxtReply.Text = "On my way"
                  shown.btnReply.PerformClick()
              End Sub)
-        Dim sent As String = phone.Read("</SYNCH>")
-        Assert.Contains("<ADDRESS>0700333</ADDRESS>", sent)
-        Assert.Contains("<BODY>On my way</BODY>", sent)
+        phone.AssertSends("0700333", "On my way")
     End Sub
 
     <Fact>
@@ -132,9 +143,7 @@ Public Class PhoneTests
                  form.txtBody.Text = "Quick hello"
                  form.Button2.PerformClick()
              End Sub)
-        Dim sent As String = phone.Read("</SYNCH>")
-        Assert.Contains("<ADDRESS>0700222</ADDRESS>", sent)
-        Assert.Contains("<BODY>Quick hello</BODY>", sent)
+        phone.AssertSends("0700222", "Quick hello")
     End Sub
 
     <Fact>
@@ -148,15 +157,12 @@ Public Class PhoneTests
                  shown.TxtReply.Text = "Sure"
                  shown.btnReply.PerformClick()
              End Sub)
-        Dim sent As String = phone.Read("</SYNCH>")
-        Assert.Contains("<ADDRESS>+447700900101</ADDRESS>", sent)
-        Assert.Contains("<BODY>Sure</BODY>", sent)
+        phone.AssertSends("+447700900101", "Sure")
     End Sub
 
     <Fact>
     Public Sub DeleteAsksThePhoneAndRemovesWhatItDeleted()
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "d1", "0700444", "Dee Fox", "Delete me", #12/3/2026 10:00:00 AM#)}}))
-        WaitFor(Function() Row(form, "d1"))
+        phone.Inbox(form, Sms("inbox", "d1", "0700444", "Dee Fox", "Delete me", #12/3/2026 10:00:00 AM#))
         Browse(form, "inbox")
         SelectRow(form, "ITEMID", "d1")
         Later(AddressOf form.DeleteToolStripMenuItem.PerformClick)
@@ -214,9 +220,8 @@ Public Class PhoneTests
 
     <Fact>
     Public Sub MoveChangesTheFolderOfEachSelectedRowOnBothSidesButNotToSent()
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #11/1/2026 10:00:00 AM#),
-                                               Sms("inbox", "m2", "0700555", "Mo Hill", "And me", #11/2/2026 10:00:00 AM#)}}))
-        WaitFor(Function() Row(form, "m2"))
+        phone.Inbox(form, Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #11/1/2026 10:00:00 AM#),
+                    Sms("inbox", "m2", "0700555", "Mo Hill", "And me", #11/2/2026 10:00:00 AM#))
         Browse(form, "inbox")
         SelectRow(form, "ITEMID", "m1", "m2")
         Drop(form, "inbox\Work")
