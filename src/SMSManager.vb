@@ -1156,7 +1156,7 @@ Public Class SMSManager
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim sms As New SMSTEXT
 
-        If handler.Connected = False Then
+        If handler Is Nothing OrElse handler.Connected = False Then
             MessageBox.Show("Please Connect the Mobile Phone", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
@@ -1577,7 +1577,7 @@ Public Class SMSManager
     End Sub
 
     Private Sub ReconcileContactsAndMessagesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReconcileContactsAndMessagesToolStripMenuItem.Click
-        If ContactsDataset.Tables("Contact").Rows.Count = 0 Then
+        If ContactsDataset.Tables("Contact") Is Nothing OrElse ContactsDataset.Tables("Contact").Rows.Count = 0 Then
             MessageBox.Show("There are No Contacts to Reconcile", "No Contacts", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If

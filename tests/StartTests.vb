@@ -42,4 +42,24 @@ Public Class StartTests
         listener.Stop()
     End Sub
 
+    <Fact>
+    Public Sub QuickMessageWithNoPhoneAndReconcileWithNoContactsShowTheirBoxesAndTheProgramGoesOn()
+        OnUi(Sub()
+                 Seed()
+                 File.Delete("contacts.xml")
+             End Sub)
+        Dim form = NewForm(Nothing)
+        OnUi(Sub()
+                 form.txtSend.Text = "07700900101"
+                 form.txtBody.Text = "On my way"
+             End Sub)
+        Later(AddressOf form.Button2.PerformClick)
+        Answer(OpenForm("No Connection"), "OK")
+        Assert.Equal("On my way", OnUi(Function() form.txtBody.Text))
+        Later(AddressOf form.ReconcileContactsAndMessagesToolStripMenuItem.PerformClick)
+        Answer(OpenForm("No Contacts"), "OK")
+        Assert.True(OnUi(Function() Application.OpenForms.Cast(Of Form)().Contains(form)))
+        OnUi(AddressOf form.Close)
+    End Sub
+
 End Class
