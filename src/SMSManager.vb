@@ -19,6 +19,7 @@ Public Class SMSManager
         Public Const BufferSize As Integer = 1024
         Public buffer(BufferSize) As Byte
         Public sb As New StringBuilder
+        Public decoder As Decoder = Encoding.UTF8.GetDecoder()
     End Class
 
     Public data As String = Nothing
@@ -60,7 +61,8 @@ Public Class SMSManager
 
         For Each address As IPAddress In ipHostInfo.AddressList
 
-            If Not address.IsIPv6LinkLocal And _
+            If address.AddressFamily = AddressFamily.InterNetwork And _
+              Not address.IsIPv6LinkLocal And _
               Not address.IsIPv6Multicast And _
               Not address.IsIPv6SiteLocal Then
                 Return address
@@ -98,6 +100,8 @@ Public Class SMSManager
                 allDone.WaitOne()
             End While
 
+        Catch e As SocketException
+            MsgBox(e.Message)
         Catch e As Exception
         End Try
 
@@ -153,22 +157,27 @@ Public Class SMSManager
         Try
             If bytesRead > 0 Then
                 ' There  might be more data, so store the data received so far.
-                state.sb.Append(Encoding.ASCII.GetString(state.buffer, 0, bytesRead))
+                Dim chars(state.decoder.GetCharCount(state.buffer, 0, bytesRead)) As Char
+                state.sb.Append(chars, 0, state.decoder.GetChars(state.buffer, 0, bytesRead, chars, 0))
 
                 ' Check for end-of-file tag. If it is not there, read 
                 ' more data.
                 content = state.sb.ToString()
                 If content.IndexOf("<EOF>") > -1 Then
-                    ' All the data has been read from the 
-                    ' client. Display it on the console.
-                    bmsg = content
-                    updatelist1(content)
+                    ' Each message up to its end-of-file tag has been read from the 
+                    ' client. Display it on the console; what follows the last one is kept.
+                    Do While content.IndexOf("<EOF>") > -1
+                        bmsg = content.Substring(0, content.IndexOf("<EOF>") + 5)
+                        content = content.Substring(bmsg.Length)
+                        updatelist1(bmsg)
 
-                    Console.WriteLine("Read {0} bytes from socket. " & vbCr & " Data : {1}", _
-                        content.Length, content)
+                        Console.WriteLine("Read {0} bytes from socket. " & vbCr & " Data : {1}", _
+                            bmsg.Length, bmsg)
+                    Loop
 
                     ' Start a new read
                     state.sb.Remove(0, state.sb.Length)
+                    state.sb.Append(content)
                     handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, 0, New AsyncCallback(AddressOf ReadCallback), state)
 
                 Else
@@ -177,6 +186,8 @@ Public Class SMSManager
 
                 End If
 
+            Else
+                handler.Close()
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -184,9 +195,9 @@ Public Class SMSManager
     End Sub
 
     Private Sub Send(ByVal handler As Socket, ByVal data As String)
-        ' Convert the string data to byte data using ASCII encoding.
+        ' Convert the string data to byte data using UTF-8 encoding.
         Try
-            Dim byteData As Byte() = Encoding.ASCII.GetBytes(data)
+            Dim byteData As Byte() = Encoding.UTF8.GetBytes(data)
 
             ' Begin sending the data to the remote device.
             If handler.Connected Then
@@ -213,7 +224,7 @@ Public Class SMSManager
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         MsgBox("Started Listening")
-        t.Start()
+        If t.ThreadState = ThreadState.Unstarted Then t.Start()
         Button1.Enabled = False
     End Sub
 
@@ -397,7 +408,7 @@ Public Class SMSManager
 
         If device.Connected Then
             Try
-                t.Start()
+                If t.ThreadState = ThreadState.Unstarted Then t.Start()
                 If device.DeviceFileExists("\Program Files\pocketSMS\Pockpcsocket.exe") Then
                     device.CreateProcess("\Program Files\pocketSMS\Pockpcsocket.exe", "")
                     started = True
@@ -457,7 +468,7 @@ Public Class SMSManager
             dv2.RowFilter = "FOLDER = 'Sent'"
             DataGridView1.DataSource = dv2
             DataGridView1.Sort(DataGridView1.Columns("RECEIVED"), System.ComponentModel.ListSortDirection.Descending)
-            lastSent = DataGridView1.Rows(0).Cells("RECEIVED").Value
+            If DataGridView1.Rows.Count > 0 Then lastSent = DataGridView1.Rows(0).Cells("RECEIVED").Value
 
             dv2.RowFilter = "FOLDER = 'inbox'"
             DataGridView1.Name = "inbox"
@@ -535,9 +546,9 @@ Public Class SMSManager
 
         Try
             serializer = New XmlSerializer(GetType(Contacts))
-            Dim contactStream As New System.IO.FileStream("contacts.xml", System.IO.FileMode.Open)
-            cn = serializer.Deserialize(contactStream)
-            contactStream.Close()
+            Using contactStream As New System.IO.FileStream("contacts.xml", System.IO.FileMode.Open)
+                cn = serializer.Deserialize(contactStream)
+            End Using
             Dim n As TreeNode = TView.Nodes.Find("Contacts", False)(0)
             Dim nodeName As String
             For xx = 0 To cn.person.Length - 1
@@ -714,6 +725,10 @@ Public Class SMSManager
 
     Private Sub reply(ByVal dg As DataGridView)
         If dg.SelectedCells.Count <= 0 Then Exit Sub
+        If handler Is Nothing OrElse handler.Connected = False Then
+            MessageBox.Show("Please Connect the Mobile Phone", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
         Dim x As Long
 
         x = dg.SelectedCells(0).RowIndex
@@ -748,6 +763,7 @@ Public Class SMSManager
 
     Private Sub frm_closed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
+            t.Abort()
             handler.Close()
         Catch ex As Exception
 
@@ -926,6 +942,7 @@ Public Class SMSManager
         Dim dropPoint As New Point(e.X, e.Y)
         Dim loc As Point = TView.PointToClient(dropPoint)
         Dim node As TreeNode = TView.GetNodeAt(loc)
+        If node Is Nothing Then Exit Sub
 
         node.BackColor = TView.BackColor
         CurrentNode = Nothing
@@ -939,6 +956,10 @@ Public Class SMSManager
             Dim moves As New MOVE
 
             Selectedcells = DataGridView1.SelectedCells
+            If folder = "Sent" Or Selectedcells.Cast(Of DataGridViewCell).Any(Function(c) c.OwningRow.Cells("Folder").Value = "Sent") Then
+                MessageBox.Show("Sorry Transfer to and from the Sent Folder is Not Supported", "Transfer Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                Exit Sub
+            End If
 
             Dim item As String
             Dim row As Long
@@ -975,10 +996,6 @@ Public Class SMSManager
 
 
 
-                If folder = "Sent" Or DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value = "Sent" Then
-                    MessageBox.Show("Sorry Transfer to and from the Sent Folder is Not Supported", "Transfer Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-                    Exit Sub
-                End If
                 DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value = folder
             Next
             BindingContext(DataGridView1.DataSource).EndCurrentEdit()
@@ -1131,7 +1148,7 @@ Public Class SMSManager
 
         If Not CurrentNode Is Nothing Then CurrentNode.BackColor = TView.BackColor
         CurrentNode = node
-        CurrentNode.BackColor = Color.Azure
+        If Not CurrentNode Is Nothing Then CurrentNode.BackColor = Color.Azure
 
     End Sub
 
@@ -1506,20 +1523,24 @@ Public Class SMSManager
 
             Dim nowText As String = Date.Now.ToString
 
-            dv2.RowFilter = "FOLDER = 'Outbox'" & " AND " & "RECEIVED <= " & "'" & nowText & "'"
+            ' The table is bound to the grid, so it is filtered, read and changed on the form's thread.
+            Me.Invoke(New MethodInvoker(Sub() dv2.RowFilter = "FOLDER = 'Outbox'" & " AND " & "RECEIVED <= " & "'" & nowText & "'"))
 
             If dv2.Count > 0 Then
                 For x = dv2.Count - 1 To 0 Step -1
-                    Dim drv As DataRowView
-                    drv = dv2.Item(x)
-                    Dim dr As DataRow
-                    dr = drv.Row
+                    If Not handler.Connected Then Exit Do
                     Dim sms As New SMSTEXT
-                    sms.BODY = dr.Item("BODY")
-                    sms.ADDRESS = dr.Item("ADDRESS")
-                    sms.CONTACTNAME = dr.Item("CONTACTNAME")
-                    sms.ITEMID = dr.Item("ITEMID")
-                    dr.Item("FOLDER") = "Waiting Sent"
+                    Me.Invoke(New MethodInvoker(Sub()
+                                                    Dim drv As DataRowView
+                                                    drv = dv2.Item(x)
+                                                    Dim dr As DataRow
+                                                    dr = drv.Row
+                                                    sms.BODY = dr.Item("BODY")
+                                                    sms.ADDRESS = dr.Item("ADDRESS")
+                                                    sms.CONTACTNAME = dr.Item("CONTACTNAME")
+                                                    sms.ITEMID = dr.Item("ITEMID")
+                                                    dr.Item("FOLDER") = "Waiting Sent"
+                                                End Sub))
                     Dim strWriter As New System.IO.StringWriter()
                     serializer.Serialize(strWriter, sms)
 
@@ -1540,7 +1561,7 @@ Public Class SMSManager
         dt = DataSet1.Tables("SMSTEXT")
         Dim dv2 As New DataView(dt)
         Dim dr As DataRow
-        dv2.RowFilter = "FOLDER = 'Waiting Sent'" & " AND " & "ITEMID <= " & FilterText(val(1))
+        dv2.RowFilter = "FOLDER = 'Waiting Sent'" & " AND " & "ITEMID = " & FilterText(val(1))
         For x = dv2.Count - 1 To 0 Step -1
             Dim drv As DataRowView
             drv = dv2.Item(x)
@@ -1630,7 +1651,7 @@ Public Class SMSManager
                 End If
             Next
 
-            DataSet1.Tables("SMSTEXT").Rows(messageIndex).Item("CONTACTNAME") = newcontactname
+            If newcontactname <> "" Then DataSet1.Tables("SMSTEXT").Rows(messageIndex).Item("CONTACTNAME") = newcontactname
 
         Next
         DataSet1.WriteXml("sms.xml")

@@ -122,6 +122,9 @@ Public Class BrowseTests
                  form.TView.SelectedNode = list
              End Sub)
         Dim outbox As Func(Of DataRow()) = Function() OnUi(Function() form.DataSet1.Tables("SMSTEXT").Select("CONTACTNAME = 'Gil, Hal'"))
+        Dim markedOnTheFormsThread As Boolean = False
+        Dim marking As DataColumnChangeEventHandler = Sub(s, e) If Equals(e.ProposedValue, "Waiting Sent") Then markedOnTheFormsThread = Not form.InvokeRequired
+        AddHandler form.DataSet1.Tables("SMSTEXT").ColumnChanging, marking
 
         Later(AddressOf form.SendGroupSMSToolStripMenuItem.PerformClick)
         Dim group As frmGroupSMS = Dialog(Of frmGroupSMS)()
@@ -147,9 +150,17 @@ Public Class BrowseTests
         Dim due As DataRow = outbox().First(Function(r) CStr(r("BODY")) = "Due " & Date.Today.Day)
         Assert.Contains("<ITEMID>" & CStr(due("ITEMID")) & "</ITEMID>", sent)
         Assert.Equal("Waiting Sent", due("FOLDER"))
+        RemoveHandler form.DataSet1.Tables("SMSTEXT").ColumnChanging, marking
+        Assert.True(markedOnTheFormsThread)
+        OnUi(Sub()
+                 Dim other As DataRow = form.DataSet1.Tables("SMSTEXT").Rows.Add()
+                 other("FOLDER") = "Waiting Sent"
+                 other("ITEMID") = "List::0"
+             End Sub)
         phone.Send("<SMSSENT>," & CStr(due("ITEMID")) & ",</SMSSENT>")
         WaitFor(Function() outbox().Length = 1)
         Assert.Equal("Outbox", outbox()(0)("FOLDER"))
+        Assert.Equal("Waiting Sent", Row(form, "List::0")("FOLDER"))
     End Sub
 
     <Fact>
@@ -162,7 +173,7 @@ Public Class BrowseTests
         OnUi(AddressOf alone.ReconcileContactsAndMessagesToolStripMenuItem.PerformClick)
         Assert.Equal("Baker, Anna", Row(alone, "r1")("CONTACTNAME"))
         Assert.Equal("Diaz, Carl; Baker, Anna", Row(alone, "r2")("CONTACTNAME"))
-        Assert.Equal("", Row(alone, "r3")("CONTACTNAME"))
+        Assert.Equal("Stranger", Row(alone, "r3")("CONTACTNAME"))
         Assert.Equal("Diaz, Carl", Saved("r4")("CONTACTNAME"))
         OnUi(AddressOf alone.Close)
     End Sub

@@ -1,4 +1,15 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestCollectionOrderer("SMSManager.Tests.PhoneFirst", "SMSManager.Tests")>
+
+' The phone tests share one form, listening on the fixed port; they run before the rest.
+Public Class PhoneFirst
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName <> "phone")
+    End Function
+
+End Class
 
 ' Runs the program's forms on a UI thread of their own, in one working folder, and plays the
 ' user's part on them.

@@ -2,8 +2,8 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
 
-' Plays the phone's client over loopback: what it reads from the PC carries no terminator,
-' what it sends ends with <EOF>.
+' Plays the phone's client over loopback, in UTF-8: what it reads from the PC carries no
+' terminator, what it sends ends with <EOF>.
 Public Class FakePhone
 
     Private ReadOnly client As New TcpClient(AddressFamily.InterNetwork)
@@ -27,7 +27,7 @@ Public Class FakePhone
         Do While pending.IndexOf(last, StringComparison.Ordinal) < 0
             Dim count As Integer = client.GetStream().Read(buffer, 0, buffer.Length)
             If count = 0 Then Throw New IOException("The PC closed the connection")
-            pending &= Encoding.ASCII.GetString(buffer, 0, count)
+            pending &= Encoding.UTF8.GetString(buffer, 0, count)
         Loop
         Dim ending As Integer = pending.IndexOf(last, StringComparison.Ordinal) + last.Length
         Read = pending.Substring(0, ending)
@@ -48,7 +48,7 @@ Public Class FakePhone
     End Sub
 
     Public Sub Send(ByVal message As String)
-        Dim bytes() As Byte = Encoding.ASCII.GetBytes(message & "<EOF>")
+        Dim bytes() As Byte = Encoding.UTF8.GetBytes(message & "<EOF>")
         client.GetStream().Write(bytes, 0, bytes.Length)
         Thread.Sleep(500)
     End Sub
@@ -94,18 +94,25 @@ Public Class PhoneTests
     End Sub
 
     <Fact>
-    Public Sub ConnectStartsTheClientAsksForASyncAndStartsTheOutbox()
+    Public Sub ConnectStartsTheListenerOnceAndTheClientAsksForASyncAndStartsTheOutbox()
         Assert.True(form.started)
         Assert.Equal("<SYNCH>," & CStr(#12/2/2026 5:40:00 PM#) & "," & CStr(#12/1/2026 9:20:00 AM#) & ",</SYNCH>", app.FirstSync)
         Assert.True(form.OutQueue.IsAlive)
+        Assert.Equal(IPAddress.Loopback, form.GetFirstIPv4Address(New IPHostEntry With {.AddressList = {IPAddress.Parse("2001:db8::5"), IPAddress.Loopback}}))
+
+        Later(Sub() Handle(form, "Button1_Click", EventArgs.Empty))
+        Answer(OpenForm("SMSManager"), "OK")
+        WaitFor(Function() OnUi(Function() Not form.Button1.Enabled))
+        Assert.True(form.t.IsAlive)
     End Sub
 
     <Fact>
     Public Sub SyncMergesTheInboxAndSentListsAndSavesThem()
-        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "n1", "0700111", "Pat Lee", "New one", #1/1/2030 8:00:00 AM#)}}))
-        phone.Send(Xml(New SENT With {.SMS = {Sms("Sent", "n2", "0700111", "Pat Lee", "New reply", #1/1/2030 8:05:00 AM#)}}))
+        phone.Send(Xml(New INBOX With {.SMS = {Sms("inbox", "n1", "0700111", "Pat Lee", "Café crème", #1/1/2030 8:00:00 AM#)}}) & "<EOF>" &
+                   Xml(New SENT With {.SMS = {Sms("Sent", "n2", "0700111", "Pat Lee", "New reply", #1/1/2030 8:05:00 AM#)}}))
         WaitFor(Function() Row(form, "n2"))
         Assert.Equal("inbox", Saved("n1")("FOLDER"))
+        Assert.Equal("Café crème", Saved("n1")("BODY"))
         Assert.Equal("Sent", Saved("n2")("FOLDER"))
         OnUi(AddressOf form.SynchroniseToolStripMenuItem.PerformClick)
         Assert.Equal("<SYNCH>," & CStr(#1/1/2030 8:00:00 AM#) & "," & CStr(#1/1/2030 8:05:00 AM#) & ",</SYNCH>", phone.Read("</SYNCH>"))
@@ -140,10 +147,10 @@ Public Class PhoneTests
         Assert.StartsWith("<SYNCH>", phone.Read("</SYNCH>"))
         OnUi(Sub()
                  form.txtSend.Text = "0700222"
-                 form.txtBody.Text = "Quick hello"
+                 form.txtBody.Text = "Grüße"
                  form.Button2.PerformClick()
              End Sub)
-        phone.AssertSends("0700222", "Quick hello")
+        phone.AssertSends("0700222", "Grüße")
     End Sub
 
     <Fact>
@@ -219,7 +226,7 @@ Public Class PhoneTests
     End Sub
 
     <Fact>
-    Public Sub MoveChangesTheFolderOfEachSelectedRowOnBothSidesButNotToSent()
+    Public Sub MoveChangesTheFolderOfEachSelectedRowOnBothSidesButNoneWithSentOrBelowTheFolders()
         phone.Inbox(form, Sms("inbox", "m1", "0700555", "Mo Hill", "Move me", #11/1/2026 10:00:00 AM#),
                     Sms("inbox", "m2", "0700555", "Mo Hill", "And me", #11/2/2026 10:00:00 AM#))
         Browse(form, "inbox")
@@ -240,6 +247,22 @@ Public Class PhoneTests
         Later(Sub() Drop(form, "Sent"))
         Answer(OpenForm("Transfer Error"), "OK")
         Assert.Equal("inbox", Row(form, "i2")("FOLDER"))
+
+        phone.Inbox(form, Sms("inbox", "m3", "+447700900101", "Anna Baker", "Later still", #12/1/2026 9:30:00 AM#))
+        Browse(form, "Distribution\Friends\Anna Baker")
+        SelectRow(form, "ITEMID", "m3", "s1", "i1")
+        Later(Sub() Drop(form, "inbox\Work"))
+        Answer(OpenForm("Transfer Error"), "OK")
+        Assert.Equal({"inbox", "inbox"}, {Row(form, "m3")("FOLDER"), Row(form, "i1")("FOLDER")})
+
+        Dim below As DragEventArgs = OnUi(Function()
+                                              form.TView.CollapseAll()
+                                              Dim p As Point = form.TView.PointToScreen(New Point(5, form.TView.ClientSize.Height - 5))
+                                              Return New DragEventArgs(New DataObject(form.DataGridView1.CurrentRow), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+                                          End Function)
+        Handle(form, "tView_DragOver", below)
+        Handle(form, "Dropped", below)
+        Assert.Equal("inbox", Row(form, "i1")("FOLDER"))
     End Sub
 
 End Class

@@ -14,6 +14,13 @@ Public Class StartTests
         Assert.Equal("Baker, Anna", Node(form, "Contacts\Baker, Anna").Text)
         Assert.Equal("07700900101", Node(form, "Distribution\Friends\Anna Baker").Tag)
         OnUi(AddressOf form.Close)
+
+        OnUi(Sub() Seed(Sms("inbox", "i1", "+447700900101", "Anna Baker", "Lunch?", #12/1/2026 9:15:00 AM#),
+                        Sms("inbox", "i2", "+447700900202", "Carl Diaz", "Parcel came", #12/2/2026 5:40:00 PM#)))
+        Dim nothingSent = NewForm(Nothing)
+        Assert.Equal({"i2", "i1"}, GridIds(nothingSent))
+        Assert.Equal(CStr(#12/2/2026 5:40:00 PM#), nothingSent.lastinbox)
+        OnUi(AddressOf nothingSent.Close)
     End Sub
 
     <Fact>
@@ -43,7 +50,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub QuickMessageWithNoPhoneAndReconcileWithNoContactsShowTheirBoxesAndTheProgramGoesOn()
+    Public Sub QuickMessageOrReplyWithNoPhoneAndReconcileWithNoContactsShowTheirBoxesAndTheProgramGoesOn()
         OnUi(Sub()
                  Seed()
                  File.Delete("contacts.xml")
@@ -56,10 +63,27 @@ Public Class StartTests
         Later(AddressOf form.Button2.PerformClick)
         Answer(OpenForm("No Connection"), "OK")
         Assert.Equal("On my way", OnUi(Function() form.txtBody.Text))
+        SelectRow(form, "ITEMID", "i1")
+        Later(AddressOf form.ReplyToolStripMenuItem.PerformClick)
+        Answer(OpenForm("No Connection"), "OK")
+        Assert.Empty(OnUi(Function() Application.OpenForms.OfType(Of popup)().ToArray()))
         Later(AddressOf form.ReconcileContactsAndMessagesToolStripMenuItem.PerformClick)
         Answer(OpenForm("No Contacts"), "OK")
         Assert.True(OnUi(Function() Application.OpenForms.Cast(Of Form)().Contains(form)))
         OnUi(AddressOf form.Close)
+    End Sub
+
+End Class
+
+' Runs after the phone tests (PhoneFirst) and closes the form that they share.
+<Collection("closing")>
+Public Class ClosingTests
+
+    <Fact>
+    Public Sub ClosingTheWindowEndsTheListenerSoTheProgramCanEnd()
+        Dim form = OnUi(Function() Application.OpenForms.OfType(Of Global.SMSManager.SMSManager)().Single(Function(f) f.t.IsAlive))
+        OnUi(AddressOf form.Close)
+        WaitFor(Function() Not form.t.IsAlive)
     End Sub
 
 End Class
