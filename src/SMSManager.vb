@@ -433,7 +433,7 @@ Public Class SMSManager
 
 #Region "Form Functions"
 
-    Private Sub SocketServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub SMSManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         LA(0) = LA1
         LA(1) = LA2
         LA(2) = LA3
@@ -1082,7 +1082,7 @@ Public Class SMSManager
 
     End Sub
 
-    Private Sub DataGrid1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
+    Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
 
         If e.Button = MouseButtons.Left Then
             Dim hti As DataGridView.HitTestInfo
@@ -1207,15 +1207,15 @@ Public Class SMSManager
         NotifyIcon1.Visible = False
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb1.Click
+    Private Sub cb1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb1.Click
         telephone(1)
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb2.Click
+    Private Sub cb2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb2.Click
         telephone(2)
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb3.Click
+    Private Sub cb3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb3.Click
         telephone(3)
     End Sub
 
