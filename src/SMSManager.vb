@@ -31,7 +31,7 @@ Public Class SMSManager
 
     Public serializer As XmlSerializer
     Public Shared allDone As New ManualResetEvent(False)
-    Public t As New Thread(AddressOf StartListening)
+    Public listenerThread As New Thread(AddressOf StartListening)
 
     Public sms As New SMSTEXT
     Public started As Boolean = False
@@ -224,7 +224,7 @@ Public Class SMSManager
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         MsgBox("Started Listening")
-        If t.ThreadState = ThreadState.Unstarted Then t.Start()
+        If listenerThread.ThreadState = ThreadState.Unstarted Then listenerThread.Start()
         Button1.Enabled = False
     End Sub
 
@@ -332,7 +332,7 @@ Public Class SMSManager
         If start > 0 Then
             serializer = New XmlSerializer(GetType(Contacts))
             Dim mem As MemoryStream
-            Dim i As New Contact
+            Dim person As New Contact
             Dim bc As Byte() = System.Text.Encoding.Unicode.GetBytes(bmsg.ToCharArray(), 0, start + 9)
             My.Computer.FileSystem.WriteAllBytes("contacts.xml", bc, False)
             mem = New MemoryStream(bc)
@@ -342,13 +342,13 @@ Public Class SMSManager
             Dim n As TreeNode = TView.Nodes.Find("Contacts", False)(0)
             Dim nodeName As String
             For xx = 0 To cn.person.Length - 1
-                i = cn.person(xx)
-                nodeName = i.LastName
-                If i.FirstName <> "" Then
-                    nodeName = nodeName & ", " & i.FirstName
+                person = cn.person(xx)
+                nodeName = person.LastName
+                If person.FirstName <> "" Then
+                    nodeName = nodeName & ", " & person.FirstName
                 End If
-                If n.Nodes.Find(Trim(i.FirstName & " " & i.LastName), False).Length = 0 Then
-                    n.Nodes.Add(Trim(i.FirstName & " " & i.LastName), nodeName)
+                If n.Nodes.Find(Trim(person.FirstName & " " & person.LastName), False).Length = 0 Then
+                    n.Nodes.Add(Trim(person.FirstName & " " & person.LastName), nodeName)
                 End If
             Next
         End If
@@ -408,7 +408,7 @@ Public Class SMSManager
 
         If device.Connected Then
             Try
-                If t.ThreadState = ThreadState.Unstarted Then t.Start()
+                If listenerThread.ThreadState = ThreadState.Unstarted Then listenerThread.Start()
                 If device.DeviceFileExists("\Program Files\pocketSMS\Pockpcsocket.exe") Then
                     device.CreateProcess("\Program Files\pocketSMS\Pockpcsocket.exe", "")
                     started = True
@@ -454,9 +454,9 @@ Public Class SMSManager
         cb2.Visible = False
         cb3.Visible = False
 
-        Dim t As New Thread(AddressOf startRapi)
+        Dim rapiThread As New Thread(AddressOf startRapi)
 
-        t.Start()
+        rapiThread.Start()
 
         Prefs()
         Try
@@ -490,7 +490,7 @@ Public Class SMSManager
         Try
             Send(handler, "<EXIT>")
             Thread.Sleep(2000)
-            t.Abort()
+            listenerThread.Abort()
         Catch ex As Exception
 
         End Try
@@ -552,14 +552,14 @@ Public Class SMSManager
             Dim n As TreeNode = TView.Nodes.Find("Contacts", False)(0)
             Dim nodeName As String
             For xx = 0 To cn.person.Length - 1
-                Dim i As Contact
-                i = cn.person(xx)
-                nodeName = i.LastName
-                If i.FirstName <> "" Then
-                    nodeName = nodeName & ", " & i.FirstName
+                Dim person As Contact
+                person = cn.person(xx)
+                nodeName = person.LastName
+                If person.FirstName <> "" Then
+                    nodeName = nodeName & ", " & person.FirstName
                 End If
-                If n.Nodes.Find(Trim(i.FirstName & " " & i.LastName), False).Length = 0 Then
-                    n.Nodes.Add(Trim(i.FirstName & " " & i.LastName), nodeName)
+                If n.Nodes.Find(Trim(person.FirstName & " " & person.LastName), False).Length = 0 Then
+                    n.Nodes.Add(Trim(person.FirstName & " " & person.LastName), nodeName)
                 End If
             Next
         Catch ex As Exception
@@ -763,7 +763,7 @@ Public Class SMSManager
 
     Private Sub frm_closed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
-            t.Abort()
+            listenerThread.Abort()
             handler.Close()
         Catch ex As Exception
 
@@ -968,11 +968,11 @@ Public Class SMSManager
                 item = DataGridView1.Rows.Item(CInt(row)).Cells("ITEMID").Value
                 If moves.SMS Is Nothing Then
                     ReDim moves.SMS(0)
-                    Dim smstItem As New SMSACTION
-                    smstItem.CURRENT_FOLDER = DataGridView1.Name
-                    smstItem.NEW_FOLDER = folder
-                    smstItem.ITEMID = item
-                    moves.SMS(0) = smstItem
+                    Dim smsAction As New SMSACTION
+                    smsAction.CURRENT_FOLDER = DataGridView1.Name
+                    smsAction.NEW_FOLDER = folder
+                    smsAction.ITEMID = item
+                    moves.SMS(0) = smsAction
                 Else
                     b = False
                     For a = 0 To moves.SMS.Length - 1
@@ -984,12 +984,12 @@ Public Class SMSManager
 
                     If Not b Then
                         ReDim Preserve moves.SMS(moves.SMS.Length)
-                        Dim smstItem As New SMSACTION
+                        Dim smsAction As New SMSACTION
 
-                        smstItem.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
-                        smstItem.ITEMID = item
-                        smstItem.NEW_FOLDER = folder
-                        moves.SMS(moves.SMS.Length - 1) = smstItem
+                        smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
+                        smsAction.ITEMID = item
+                        smsAction.NEW_FOLDER = folder
+                        moves.SMS(moves.SMS.Length - 1) = smsAction
                     End If
                 End If
 
@@ -1034,7 +1034,7 @@ Public Class SMSManager
 
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         Dim item As String
-        Dim val As New DELETE
+        Dim deletes As New DELETE
         Dim a As Long
 
         Selectedcells = DataGridView1.SelectedCells
@@ -1046,36 +1046,36 @@ Public Class SMSManager
 
             row = Selectedcells(x).RowIndex
             item = DataGridView1.Rows.Item(CInt(row)).Cells("ITEMID").Value
-            If val.SMS Is Nothing Then
-                ReDim val.SMS(0)
-                Dim smstItem As New SMSACTION
-                smstItem.CURRENT_FOLDER = DataGridView1.Name
-                smstItem.ITEMID = item
-                val.SMS(0) = smstItem
+            If deletes.SMS Is Nothing Then
+                ReDim deletes.SMS(0)
+                Dim smsAction As New SMSACTION
+                smsAction.CURRENT_FOLDER = DataGridView1.Name
+                smsAction.ITEMID = item
+                deletes.SMS(0) = smsAction
             Else
                 b = False
-                For a = 0 To val.SMS.Length - 1
-                    If val.SMS(a).ITEMID = item Then
+                For a = 0 To deletes.SMS.Length - 1
+                    If deletes.SMS(a).ITEMID = item Then
                         b = True
                         Exit For
                     End If
                 Next
 
                 If Not b Then
-                    ReDim Preserve val.SMS(val.SMS.Length)
-                    Dim smstItem As New SMSACTION
+                    ReDim Preserve deletes.SMS(deletes.SMS.Length)
+                    Dim smsAction As New SMSACTION
 
-                    smstItem.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
-                    smstItem.ITEMID = item
-                    val.SMS(val.SMS.Length - 1) = smstItem
+                    smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
+                    smsAction.ITEMID = item
+                    deletes.SMS(deletes.SMS.Length - 1) = smsAction
                 End If
             End If
         Next
 
-        If MessageBox.Show("Are you sure you want to delete these " & val.SMS.Length.ToString & " Items?", "Delete Items", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show("Are you sure you want to delete these " & deletes.SMS.Length.ToString & " Items?", "Delete Items", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
             Dim strWriter As New System.IO.StringWriter()
             Dim serializer As New XmlSerializer(GetType(DELETE))
-            serializer.Serialize(strWriter, val)
+            serializer.Serialize(strWriter, deletes)
             Send(handler, strWriter.ToString())
         End If
 
@@ -1220,30 +1220,30 @@ Public Class SMSManager
     End Sub
 
     Private Sub telephone(ByVal number As Integer)
-        Dim njNumber As String = "<PHONE>," & LA(number).Text & ",</PHONE>"
+        Dim phoneMessage As String = "<PHONE>," & LA(number).Text & ",</PHONE>"
 
-        Send(handler, njNumber)
+        Send(handler, phoneMessage)
     End Sub
 
 #End Region
     Private Sub NewFolderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFolderToolStripMenuItem.Click
         Dim foldername As String
 
-        Dim folderr As String = ""
+        Dim rootFolder As String = ""
         If TView.SelectedNode.FullPath.StartsWith("inbox") Then
-            folderr = "inbox"
+            rootFolder = "inbox"
         End If
         If TView.SelectedNode.FullPath.StartsWith("Distribution") Then
-            folderr = "Distribution"
+            rootFolder = "Distribution"
         End If
-        If folderr = "" Then Exit Sub
+        If rootFolder = "" Then Exit Sub
 
 
-        Dim f As String = Trim(folderr)
+        Dim f As String = Trim(rootFolder)
         If f = "inbox" Then
             Try
                 If handler.Connected Then
-                    foldername = InputBox("New Folder Name", folderr & " Folder Name")
+                    foldername = InputBox("New Folder Name", rootFolder & " Folder Name")
                     Send(handler, "<NEWFOLDER>" & "," & Trim(foldername) & "," & "</NEWFOLDER>")
                 End If
             Catch ex As Exception
@@ -1299,22 +1299,22 @@ Public Class SMSManager
     End Sub
 
     Private Sub LoadList()
-        Dim sn1(), sn2(), sn3(), sn4(), sn5() As String, Count As Long
+        Dim parentPaths(), numbers(), names(), fields(), parentNames() As String, i As Long
 
         Try
             Dim fs As System.IO.TextReader
             fs = My.Computer.FileSystem.OpenTextFileReader("Distribution.txt")
             Dim x As Long = 0
-            Count = 0
+            i = 0
             Dim ended As Boolean = False
             Do Until ended
                 Try
-                    sn4 = fs.ReadLine.Split("#")
-                    ReDim Preserve sn3(x), sn2(x), sn1(x), sn5(x)
-                    sn3(x) = sn4(0)
-                    sn2(x) = sn4(1)
-                    sn1(x) = sn4(2)
-                    sn5(x) = sn4(3)
+                    fields = fs.ReadLine.Split("#")
+                    ReDim Preserve names(x), numbers(x), parentPaths(x), parentNames(x)
+                    names(x) = fields(0)
+                    numbers(x) = fields(1)
+                    parentPaths(x) = fields(2)
+                    parentNames(x) = fields(3)
                     x += 1
                 Catch ex As Exception
                     ended = True
@@ -1322,16 +1322,16 @@ Public Class SMSManager
                 End Try
             Loop
             Dim n As TreeNode
-            Dim n1 As TreeNode()
+            Dim parents As TreeNode()
 
-            For x = 0 To sn1.Length - 1
-                If sn1(x) <> "" Then
-                    n1 = TView.Nodes.Find(sn5(x), True)
-                    For Count = 0 To n1.Length - 1
-                        If n1(Count).FullPath = sn1(x) Then
-                            n = n1(Count).Nodes.Add(sn3(x))
-                            n.Name = sn3(x)
-                            n.Tag = sn2(x)
+            For x = 0 To parentPaths.Length - 1
+                If parentPaths(x) <> "" Then
+                    parents = TView.Nodes.Find(parentNames(x), True)
+                    For i = 0 To parents.Length - 1
+                        If parents(i).FullPath = parentPaths(x) Then
+                            n = parents(i).Nodes.Add(names(x))
+                            n.Name = names(x)
+                            n.Tag = numbers(x)
                             Exit For
                         End If
 
@@ -1440,8 +1440,8 @@ Public Class SMSManager
     Private Sub SendGroupSMSToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendGroupSMSToolStripMenuItem.Click
 
         Dim node As TreeNode = TView.SelectedNode
-        Dim Contacts() As String, Arr() As String
-        Processlist(Contacts, Arr, node)
+        Dim contactNames() As String, numbers() As String
+        Processlist(contactNames, numbers, node)
 
         Dim n As String = ""
         Dim GroupText As New frmGroupSMS
@@ -1452,10 +1452,10 @@ Public Class SMSManager
 
             GroupText.pDate.Value = Today
             GroupText.pTime.Value = Now
-            For x = 0 To Arr.Length - 1
-                GroupText.txtRecipients.Text = GroupText.txtRecipients.Text & Contacts(x)
-                n = n & Arr(x)
-                If Not x = Arr.Length - 1 Then
+            For x = 0 To numbers.Length - 1
+                GroupText.txtRecipients.Text = GroupText.txtRecipients.Text & contactNames(x)
+                n = n & numbers(x)
+                If Not x = numbers.Length - 1 Then
                     GroupText.txtRecipients.Text = GroupText.txtRecipients.Text & ", "
                     n = n & ", "
                 End If
@@ -1478,36 +1478,36 @@ Public Class SMSManager
         GroupText.Dispose()
 
     End Sub
-    Private Sub Processlist(ByRef contacts() As String, ByRef Arr() As String, ByVal node As TreeNode)
+    Private Sub Processlist(ByRef contacts() As String, ByRef numbers() As String, ByVal node As TreeNode)
         Dim found As Boolean = False
         For Each n As TreeNode In node.Nodes
             Dim nodeName As String = n.Name
             Dim number As String = n.Tag
             If number <> "" Then
                 found = False
-                If Arr Is Nothing Then
-                    ReDim Preserve Arr(0)
-                    Arr(0) = number
+                If numbers Is Nothing Then
+                    ReDim Preserve numbers(0)
+                    numbers(0) = number
                     ReDim Preserve contacts(0)
                     contacts(0) = nodeName
                 Else
-                    For y As Long = 0 To Arr.Length - 1
-                        If Arr(y) = number Then
+                    For y As Long = 0 To numbers.Length - 1
+                        If numbers(y) = number Then
                             found = True
                             Exit For
                         End If
                     Next
                     If Not found Then
-                        Dim length As Long = Arr.Length
-                        ReDim Preserve Arr(length)
-                        Arr(length) = number
+                        Dim length As Long = numbers.Length
+                        ReDim Preserve numbers(length)
+                        numbers(length) = number
                         ReDim Preserve contacts(length)
                         contacts(length) = nodeName
                     End If
                 End If
             End If
             If n.Nodes.Count > 0 Then
-                Processlist(contacts, Arr, n)
+                Processlist(contacts, numbers, n)
             End If
 
         Next
@@ -1556,12 +1556,12 @@ Public Class SMSManager
     End Sub
 
     Private Sub DeleteWaiting(ByVal bmsg As String)
-        Dim val() As String = bmsg.Split(",")
+        Dim fields() As String = bmsg.Split(",")
         Dim dt As New DataTable
         dt = DataSet1.Tables("SMSTEXT")
         Dim dv2 As New DataView(dt)
         Dim dr As DataRow
-        dv2.RowFilter = "FOLDER = 'Waiting Sent'" & " AND " & "ITEMID = " & FilterText(val(1))
+        dv2.RowFilter = "FOLDER = 'Waiting Sent'" & " AND " & "ITEMID = " & FilterText(fields(1))
         For x = dv2.Count - 1 To 0 Step -1
             Dim drv As DataRowView
             drv = dv2.Item(x)

@@ -103,7 +103,7 @@ Public Class PhoneTests
         Later(Sub() Handle(form, "Button1_Click", EventArgs.Empty))
         Answer(OpenForm("SMSManager"), "OK")
         WaitFor(Function() OnUi(Function() Not form.Button1.Enabled))
-        Assert.True(form.t.IsAlive)
+        Assert.True(form.listenerThread.IsAlive)
     End Sub
 
     <Fact>

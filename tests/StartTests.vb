@@ -81,9 +81,9 @@ Public Class ClosingTests
 
     <Fact>
     Public Sub ClosingTheWindowEndsTheListenerSoTheProgramCanEnd()
-        Dim form = OnUi(Function() Application.OpenForms.OfType(Of Global.SMSManager.SMSManager)().Single(Function(f) f.t.IsAlive))
+        Dim form = OnUi(Function() Application.OpenForms.OfType(Of Global.SMSManager.SMSManager)().Single(Function(f) f.listenerThread.IsAlive))
         OnUi(AddressOf form.Close)
-        WaitFor(Function() Not form.t.IsAlive)
+        WaitFor(Function() Not form.listenerThread.IsAlive)
     End Sub
 
 End Class
