@@ -73,9 +73,6 @@ Public Class SMSManager
     End Function
 
     Public Sub StartListening()
-        ' Data buffer for incoming data.
-        Dim bytes() As Byte = New [Byte](1024) {}
-
         ' Establish the local endpoint for the socket.
         Dim ipHostInfo As IPHostEntry = Dns.GetHostEntry(Dns.GetHostName())
         Dim localAddress As IPAddress = GetFirstIPv4Address(ipHostInfo)
@@ -239,11 +236,10 @@ Public Class SMSManager
         Dim dv2 As DataView
         Dim mem As MemoryStream
 
-        Dim dt1 As New DataTable
+        Dim dt1 As DataTable
         bmsg = bmsg.Replace("<EOF>", "")
         If bmsg.Contains("<INBOX") Then
             serializer = New XmlSerializer(GetType(INBOX))
-            Dim i As New INBOX
             Dim bm As Byte() = System.Text.Encoding.Unicode.GetBytes(bmsg)
             mem = New MemoryStream(bm)
             mem.Position = 0
@@ -254,9 +250,6 @@ Public Class SMSManager
             End Try
             DataSet2.ReadXml(mem)
             DataSet1.Merge(DataSet2)
-
-            dt1.Columns.Add("RECEIVED", GetType(DateTime))
-            dt1.Columns("RECEIVED").DataType = GetType(DateTime)
 
             dt1 = DataSet1.Tables("SMSTEXT")
             dv2 = New DataView(dt1)
@@ -271,7 +264,6 @@ Public Class SMSManager
             Dim start As Integer = InStr(bmsg, "</SENT>")
             If start > 0 Then
                 serializer = New XmlSerializer(GetType(SENT))
-                Dim i As New SENT()
                 Dim bm As Byte() = System.Text.Encoding.Unicode.GetBytes(bmsg.ToCharArray(), 0, start + 6)
                 mem = New MemoryStream(bm)
                 mem.Position = 0
@@ -332,7 +324,7 @@ Public Class SMSManager
         If start > 0 Then
             serializer = New XmlSerializer(GetType(Contacts))
             Dim mem As MemoryStream
-            Dim person As New Contact
+            Dim person As Contact
             Dim bc As Byte() = System.Text.Encoding.Unicode.GetBytes(bmsg.ToCharArray(), 0, start + 9)
             My.Computer.FileSystem.WriteAllBytes("contacts.xml", bc, False)
             mem = New MemoryStream(bc)
@@ -360,11 +352,10 @@ Public Class SMSManager
 
     Private Sub deleteItems(ByVal bmsg As String)
         Dim start As Integer = InStr(bmsg, "/DELETE>")
-        Dim folder As String
         If start > 0 Then
 
             serializer = New XmlSerializer(GetType(DELETE))
-            Dim d As New DELETE
+            Dim d As DELETE
             Dim b As Byte()
             Dim mem As MemoryStream
 
@@ -374,7 +365,6 @@ Public Class SMSManager
             d = serializer.Deserialize(mem)
             For yy = 0 To d.SMS.Length - 1
                 Dim id As String = d.SMS(yy).ITEMID
-                folder = d.SMS(yy).CURRENT_FOLDER
                 DataSet1.Tables("SMSTEXT").Select("ITEMID = " & FilterText(id))(0).Delete()
             Next
         End If
@@ -462,7 +452,6 @@ Public Class SMSManager
         Try
             DataSet1.ReadXmlSchema("input.xsd")
             DataSet1.ReadXml("sms.xml")
-            Dim x As String = "FOLDER = 'Sent'"
             Dim dt1 As DataTable = DataSet1.Tables("SMSTEXT")
             Dim dv2 As New DataView(dt1)
             dv2.RowFilter = "FOLDER = 'Sent'"
@@ -503,10 +492,6 @@ Public Class SMSManager
 
     Private Sub synch()
         Dim s(3) As String
-        Dim time As Integer
-        time = DataGridView1.RowCount
-        For i = 0 To time
-        Next
 
         s(0) = "<SYNCH>"
         s(1) = lastinbox
@@ -733,13 +718,13 @@ Public Class SMSManager
 
         x = dg.SelectedCells(0).RowIndex
         Dim pn As String
-        pn = dg.Rows(CInt(x)).Cells("ADDRESS").Value
+        pn = dg.Rows(x).Cells("ADDRESS").Value
 
         Dim incoming As New popup
         incoming.txtFrom.Text = pn
         incoming.showreply = True
-        incoming.txtSubject.Text = dg.Rows(CInt(x)).Cells("BODY").Value
-        incoming.Text = dg.Rows(CInt(x)).Cells("CONTACTNAME").Value
+        incoming.txtSubject.Text = dg.Rows(x).Cells("BODY").Value
+        incoming.Text = dg.Rows(x).Cells("CONTACTNAME").Value
         If incoming.ShowDialog = Windows.Forms.DialogResult.Yes Then
             Dim replySms As New SMSTEXT
             replySms.BODY = incoming.reply
@@ -774,7 +759,7 @@ Public Class SMSManager
 
     Private Sub tview_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TView.DoubleClick
         Dim dvx1 As DataView
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Label1.Visible = False
         txtMessage.Visible = False
         dt = DataSet1.Tables("SMSTEXT")
@@ -937,8 +922,6 @@ Public Class SMSManager
     End Sub
 
     Private Sub Dropped(ByVal sender As Object, ByVal e As DragEventArgs) Handles TView.DragDrop
-        Dim selectedItem As DataGridViewRow = CType(e.Data.GetData(GetType(DataGridViewRow)), DataGridViewRow)
-
         Dim dropPoint As New Point(e.X, e.Y)
         Dim loc As Point = TView.PointToClient(dropPoint)
         Dim node As TreeNode = TView.GetNodeAt(loc)
@@ -965,7 +948,7 @@ Public Class SMSManager
             Dim row As Long
             For x = 0 To Selectedcells.Count - 1
                 row = Selectedcells(x).RowIndex
-                item = DataGridView1.Rows.Item(CInt(row)).Cells("ITEMID").Value
+                item = DataGridView1.Rows.Item(row).Cells("ITEMID").Value
                 If moves.SMS Is Nothing Then
                     ReDim moves.SMS(0)
                     Dim smsAction As New SMSACTION
@@ -986,7 +969,7 @@ Public Class SMSManager
                         ReDim Preserve moves.SMS(moves.SMS.Length)
                         Dim smsAction As New SMSACTION
 
-                        smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
+                        smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(row).Cells("Folder").Value
                         smsAction.ITEMID = item
                         smsAction.NEW_FOLDER = folder
                         moves.SMS(moves.SMS.Length - 1) = smsAction
@@ -996,7 +979,7 @@ Public Class SMSManager
 
 
 
-                DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value = folder
+                DataGridView1.Rows.Item(row).Cells("Folder").Value = folder
             Next
             BindingContext(DataGridView1.DataSource).EndCurrentEdit()
             Select Case UCase(DataGridView1.Name)
@@ -1045,7 +1028,7 @@ Public Class SMSManager
         For x = 0 To Selectedcells.Count - 1
 
             row = Selectedcells(x).RowIndex
-            item = DataGridView1.Rows.Item(CInt(row)).Cells("ITEMID").Value
+            item = DataGridView1.Rows.Item(row).Cells("ITEMID").Value
             If deletes.SMS Is Nothing Then
                 ReDim deletes.SMS(0)
                 Dim smsAction As New SMSACTION
@@ -1065,7 +1048,7 @@ Public Class SMSManager
                     ReDim Preserve deletes.SMS(deletes.SMS.Length)
                     Dim smsAction As New SMSACTION
 
-                    smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(CInt(row)).Cells("Folder").Value
+                    smsAction.CURRENT_FOLDER = DataGridView1.Rows.Item(row).Cells("Folder").Value
                     smsAction.ITEMID = item
                     deletes.SMS(deletes.SMS.Length - 1) = smsAction
                 End If
@@ -1098,9 +1081,9 @@ Public Class SMSManager
                     Label1.Visible = False
                     txtMessage.Visible = False
 
-                    contactText = Trim(DataGridView1.Rows.Item(CInt(Rowindex)).Cells("FirstName").Value + " " + DataGridView1.Rows.Item(CInt(Rowindex)).Cells("LastName").Value)
+                    contactText = Trim(DataGridView1.Rows.Item(Rowindex).Cells("FirstName").Value + " " + DataGridView1.Rows.Item(Rowindex).Cells("LastName").Value)
                 Else
-                    contactText = DataGridView1.Rows.Item(CInt(Rowindex)).Cells("CONTACTNAME").Value
+                    contactText = DataGridView1.Rows.Item(Rowindex).Cells("CONTACTNAME").Value
                     txtMessage.Text = row.Cells("Body").Value
                     Selectedcells = DataGridView1.SelectedCells
                     If row.Cells("Folder").Value = "Sent" Then
@@ -1239,8 +1222,7 @@ Public Class SMSManager
         If rootFolder = "" Then Exit Sub
 
 
-        Dim f As String = Trim(rootFolder)
-        If f = "inbox" Then
+        If rootFolder = "inbox" Then
             Try
                 If handler.Connected Then
                     foldername = InputBox("New Folder Name", rootFolder & " Folder Name")
@@ -1248,7 +1230,7 @@ Public Class SMSManager
                 End If
             Catch ex As Exception
             End Try
-        ElseIf f = "Distribution" Then
+        ElseIf rootFolder = "Distribution" Then
             Dim n As TreeNode = TView.SelectedNode.Nodes.Add("New Distribution List")
             TView.SelectedNode = n
             n.BeginEdit()
@@ -1350,11 +1332,11 @@ Public Class SMSManager
             Dim contactText As String
             Dim mobileNumber As String
             If DataGridView1.Name = "Contacts" Then
-                contactText = Trim(DataGridView1.Rows.Item(CInt(Rowindex)).Cells("FirstName").Value + " " + DataGridView1.Rows.Item(CInt(Rowindex)).Cells("LastName").Value)
-                mobileNumber = DataGridView1.Rows.Item(CInt(Rowindex)).Cells("MobileTelephoneNumber").Value
+                contactText = Trim(DataGridView1.Rows.Item(Rowindex).Cells("FirstName").Value + " " + DataGridView1.Rows.Item(Rowindex).Cells("LastName").Value)
+                mobileNumber = DataGridView1.Rows.Item(Rowindex).Cells("MobileTelephoneNumber").Value
             Else
-                contactText = DataGridView1.Rows.Item(CInt(Rowindex)).Cells("CONTACTNAME").Value
-                mobileNumber = DataGridView1.Rows.Item(CInt(Rowindex)).Cells("ADDRESS").Value
+                contactText = DataGridView1.Rows.Item(Rowindex).Cells("CONTACTNAME").Value
+                mobileNumber = DataGridView1.Rows.Item(Rowindex).Cells("ADDRESS").Value
             End If
             Dim n1 As TreeNode()
             n1 = node.Nodes.Find(contactText, True)
@@ -1369,8 +1351,6 @@ Public Class SMSManager
 
             Dim x As Long
             For x = 0 To Selectedcells.Count - 1
-                Dim row As Long
-                row = Selectedcells(x).RowIndex
                 Item = Selectedcells(x).OwningRow
                 Dim contactText As String
                 Dim mobileNumber As String
@@ -1406,10 +1386,8 @@ Public Class SMSManager
 
     Private Sub TView_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TView.AfterLabelEdit
         TView.Update()
-        Dim newnode As TreeNode
         Dim newLabel As String
         newLabel = e.Label
-        newnode = e.Node
         e.Node.Name = newLabel
         e.Node.Text = newLabel
 
@@ -1514,10 +1492,9 @@ Public Class SMSManager
     End Sub
 
     Private Sub ProcessOutbox()
-        Dim dt As New DataTable
+        Dim dt As DataTable
         dt = DataSet1.Tables("SMSTEXT")
         Dim dv2 As New DataView(dt)
-        Dim cancel As Boolean = False
         Dim serializer As XmlSerializer = New XmlSerializer(GetType(SMSTEXT))
         Do While handler.Connected
 
@@ -1557,7 +1534,7 @@ Public Class SMSManager
 
     Private Sub DeleteWaiting(ByVal bmsg As String)
         Dim fields() As String = bmsg.Split(",")
-        Dim dt As New DataTable
+        Dim dt As DataTable
         dt = DataSet1.Tables("SMSTEXT")
         Dim dv2 As New DataView(dt)
         Dim dr As DataRow
@@ -1593,7 +1570,7 @@ Public Class SMSManager
     Private Sub PhoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PhoneToolStripMenuItem.Click
         If DataGridView1.SelectedCells.Count <= 0 Then Exit Sub
         Dim x As Long = DataGridView1.SelectedCells(0).RowIndex
-        Dim number As String = DataGridView1.Rows(CInt(x)).Cells("ADDRESS").Value
+        Dim number As String = DataGridView1.Rows(x).Cells("ADDRESS").Value
         Send(handler, "<PHONE>," & number & ",</PHONE>")
     End Sub
 
