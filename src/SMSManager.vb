@@ -257,7 +257,7 @@ Public Class SMSManager
             dg.DataSource = dv2
 
             dg.Sort(dg.Columns("RECEIVED"), System.ComponentModel.ListSortDirection.Descending)
-            lastinbox = dg.Rows(0).Cells("RECEIVED").Value
+            If dg.Rows.Count > 0 Then lastinbox = dg.Rows(0).Cells("RECEIVED").Value
             DataSet1.WriteXmlSchema("input.xsd")
             DataSet1.WriteXml("sms.xml")
         ElseIf bmsg.Contains("<SENT") Then

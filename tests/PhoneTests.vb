@@ -9,11 +9,11 @@ Public Class FakePhone
     Private ReadOnly client As New TcpClient(AddressFamily.InterNetwork)
     Private pending As String = ""
 
-    Public Sub New()
+    Public Sub New(Optional ByVal port As Integer = 11000)
         Dim pc As IPAddress = Dns.GetHostEntry(Dns.GetHostName()).AddressList.First(Function(a) a.AddressFamily = AddressFamily.InterNetwork)
         WaitFor(Function()
                     Try
-                        client.Connect(pc, 11000)
+                        client.Connect(pc, port)
                     Catch ex As SocketException
                     End Try
                     Return client.Connected
@@ -118,6 +118,30 @@ Public Class PhoneTests
         Assert.Equal("<SYNCH>," & CStr(#1/1/2030 8:00:00 AM#) & "," & CStr(#1/1/2030 8:05:00 AM#) & ",</SYNCH>", phone.Read("</SYNCH>"))
         Browse(form, "inbox")
         Assert.Equal("n1", GridIds(form)(0))
+    End Sub
+
+    ' A form of its own, holding no inbox row, accepts this phone as it accepts one on port 11000.
+    <Fact>
+    Public Sub SyncWithNoInboxRowSavesAnInboxListFiledInFoldersAndTheSentListAfterIt()
+        OnUi(Sub() Seed(Sms("Work", "w1", "+447700900303", "Eve Foster", "Thursday", #11/28/2026 8:05:00 AM#)))
+        Dim own = NewForm(Nothing)
+        Dim listener As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+        listener.Bind(New IPEndPoint(own.GetFirstIPv4Address(Dns.GetHostEntry(Dns.GetHostName())), 0))
+        listener.Listen(1)
+        listener.BeginAccept(AddressOf own.AcceptCallback, listener)
+        Dim filed As New FakePhone(CType(listener.LocalEndPoint, IPEndPoint).Port)
+        filed.Read("</SYNCH>")
+        filed.Send(Xml(New INBOX With {.SMS = {Sms("Work", "f1", "0700666", "Jo Kay", "Filed", #12/4/2026 10:00:00 AM#)}}))
+        filed.Send(Xml(New SENT With {.SMS = {Sms("Sent", "f2", "0700666", "Jo Kay", "Noted", #12/4/2026 10:05:00 AM#)}}))
+        Dim box As Func(Of Form) = Function() OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "SMSManager"))
+        WaitFor(Function() Row(own, "f2") IsNot Nothing OrElse box() IsNot Nothing)
+        Dim shown As Form = box()
+        If shown IsNot Nothing Then Answer(shown, "OK")
+        own.handler.Close()
+        OnUi(AddressOf own.Close)
+        listener.Close()
+        Assert.Null(shown)
+        Assert.Equal({"Work", "Sent"}, {Saved("f1")("FOLDER"), Saved("f2")("FOLDER")})
     End Sub
 
     <Fact>
